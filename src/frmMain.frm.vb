@@ -1,0 +1,546 @@
+Option Compare Text
+Imports System.Math
+Imports System.Drawing.Imaging
+Imports System.Drawing.ColorTranslator
+
+#Disable Warning BC42105 ' Function doesn't return a value on all code paths
+Partial Friend Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Private Structure BarData 'Holds Date/Open/High/Low/Close/Volume Information
+        Dim jDate As Double
+        Dim OpenPrice As Double
+        Dim HighPrice As Double
+        Dim LowPrice As Double
+        Dim ClosePrice As Double
+        Dim Volume As Double
+    End Structure
+
+    ''' <summary>
+    ''' Opening this menu runs the same action as clicking it.
+    ''' </summary>
+    Public Sub mnuSave_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSave.Popup
+        mnuSave_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSave.Click
+        On Error GoTo L0
+        StockChartX1.SaveFile(OpenSaveDialog())
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuLoad_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLoad.Popup
+        mnuLoad_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLoad.Click
+        On Error GoTo L0
+        StockChartX1.LoadFile(OpenLoadDialog())
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuAddSymbols_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddSymbols.Popup
+        mnuAddSymbols_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuAddSymbols_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddSymbols.Click
+        ' Each symbol is placed at a record index and at that record's low or high value. The
+        ' tooltip stop is the low at record 50 minus 1; for example, a low of 27.40 gives a stop
+        ' of $26.40.
+        StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.low", 50), 50, STOCKCHARTXLib.SymbolType.LimitBuy, "Buy 1", "Buy MSFT here" + Chr(13) + Chr(10) + "and place stop at $" & CStr(CDec(StockChartX1.GetValue("msft.low", 50) - 1)))
+        StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.high", 55), 55, STOCKCHARTXLib.SymbolType.LimitSell, "Sell 1", "Sell MSFT NOW BEFORE YOU GO BROKE!!!")
+        StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.low", 65), 65, STOCKCHARTXLib.SymbolType.Exit, "Exit 1", "EXIT!")
+
+        StockChartX1.AddUserSymbolObject(STOCKCHARTXLib.SymbolType.Exit, "Test", "This is a user" + Chr(13) + Chr(10) + "defined symbol")
+    End Sub
+
+    Public Sub mnuAddFileBmp_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddFileBmp.Popup
+        mnuAddFileBmp_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuAddFileBmp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddFileBmp.Click
+        ' The bitmaps are loaded from the current working directory, which may differ from the
+        ' executable's folder.
+        StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 25), 25, Environment.CurrentDirectory & "\smiley.bmp", "Smile", "This smiley is " & Chr(13) + Chr(10) & Environment.CurrentDirectory & "\Smiley.bmp")
+        StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 40), 40, Environment.CurrentDirectory & "\Pin.bmp", "Pin", "")
+    End Sub
+
+    Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHelp.Click
+        ' SelectedIndex is -1 when no indicator is selected in the combo box.
+        StockChartX1.ShowHelp(Environment.CurrentDirectory & "\TA.chm", cboIndicators.SelectedIndex)
+    End Sub
+
+    Public Sub mnuTrendLine_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        mnuTrendLine_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuTrendLine_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        StockChartX1.AddUserTrendLine("My Trend Line")
+    End Sub
+
+    Private Sub mniDeleteSeries_Click(sender As Object, e As EventArgs) Handles mniDeleteSeries.Click
+        ' m_name holds the item from the most recent right-click.
+        StockChartX1.RemoveSeries(m_name)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Private Sub mniDeleteObject_Click(sender As Object, e As EventArgs) Handles mniDeleteObject.Click
+        ' m_objectType and m_name hold the item from the most recent right-click.
+        StockChartX1.RemoveObject(m_objectType, m_name)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Private Sub StockChartX1_DeleteSeries(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_DeleteSeriesEvent) Handles StockChartX1.DeleteSeries
+        LogEvent("DeleteSeries: " & CStr(eventArgs.name))
+    End Sub
+
+    Private Sub StockChartX1_ItemDoubleClick(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemDoubleClickEvent) Handles StockChartX1.ItemDoubleClick
+        LogEvent("ItemDoubleClick: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+    End Sub
+
+    Private Sub StockChartX1_ItemLeftClick(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemLeftClickEvent) Handles StockChartX1.ItemLeftClick
+        LogEvent("ItemLeftClick: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+    End Sub
+
+    Private Sub StockChartX1_ItemMouseMove(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemMouseMoveEvent) Handles StockChartX1.ItemMouseMove
+        LogEvent("ItemMouseMove: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+    End Sub
+
+    Private Sub StockChartX1_ItemRightClick(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemRightClickEvent) Handles StockChartX1.ItemRightClick
+
+        ' Show ContextMenu
+        m_X = eventArgs.x
+        m_Y = eventArgs.y
+        Dim Loc As Point
+        ' The event's x and y are relative to the control. Adding the control's Left and Top gives
+        ' form coordinates, which is what ContextMenu.Show expects with Me as the owner.
+        Loc.X = m_X + StockChartX1.Left
+        Loc.Y = m_Y + StockChartX1.Top
+        ' The name and type are kept so the Delete menu handlers can act on this item after the
+        ' menu closes.
+        m_name = eventArgs.name
+        m_objectType = eventArgs.objectType
+        ' Series types get the series menu, which calls RemoveSeries. Panels, symbols and line
+        ' studies get the object menu, which calls RemoveObject. Other types show no menu but are
+        ' still logged.
+        If eventArgs.objectType = STOCKCHARTXLib.ObjectType.LineSeries Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.CandleSeries Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.PriceSeries Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.HistogramSeries Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.IndicatorSeries Then ' Series
+            ctmDeleteSeries.Show(Me, Loc)
+            StockChartX1.Update()
+        ElseIf eventArgs.objectType = STOCKCHARTXLib.ObjectType.StudyPanel Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.UserSymbolObject Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.LineStudy Or eventArgs.objectType = STOCKCHARTXLib.ObjectType.SymbolObject Then ' Symbols
+            ctmDeleteObject.Show(Me, Loc)
+        End If
+
+        LogEvent("ItemRightClick: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+    End Sub
+
+    Private Sub StockChartX1_Zoom(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles StockChartX1.Zoom
+        LogEvent("Zoom")
+    End Sub
+
+    Private Sub StockChartX1_Scroll(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles StockChartX1.Scroll
+        LogEvent("Scroll")
+    End Sub
+
+    Private Sub StockChartX1_ShowDialog(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles StockChartX1.ShowDialog
+        LogEvent("ShowDialog")
+    End Sub
+
+    Private Sub StockChartX1_ShowInfoPanel(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles StockChartX1.ShowInfoPanel
+        LogEvent("ShowInfoPanel")
+    End Sub
+
+    Private Sub StockChartX1_SelectSeries(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_SelectSeriesEvent) Handles StockChartX1.SelectSeries
+        LogEvent("SelectSeries: " & CStr(eventArgs.name))
+    End Sub
+
+    Private Sub StockChartX1_MouseMoveEvent(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_MouseMoveEvent) Handles StockChartX1.MouseMoveEvent
+        On Error Resume Next
+        ' The record under the mouse is kept in m_record. Errors while updating the text box are
+        ' ignored.
+        m_record = eventArgs.record
+        txtMouse.Text = "Record " & CStr(eventArgs.record) & ", X=" & CStr(eventArgs.x) & ", Y=" & CStr(eventArgs.y)
+    End Sub
+
+    Private Sub StockChartX1_PaintEvent(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_PaintEvent) Handles StockChartX1.PaintEvent
+        Dim Panel1 As Integer
+        Panel1 = StockChartX1.GetPanelBySeriesName("msft.close")
+
+        ' The control raises PaintEvent once per panel. The last-tick label is drawn only while
+        ' the panel holding msft.close is being painted.
+        If (Panel1 <> eventArgs.panel) Then
+            Exit Sub
+        End If
+
+        ' Show Real-Time labels
+        If StockChartX1.RealTimeXLabels = 0 Then
+            Exit Sub
+        End If
+
+        Dim Val As Double
+        ' The label shows the close of the last visible record, not the last loaded one.
+        Val = (StockChartX1.GetValue("msft.close", StockChartX1.LastVisibleRecord))
+
+        StockChartX1.ShowLastTick("msft.close", Val)
+
+    End Sub
+
+    Private Sub StockChartX1_EnumIndicator(ByVal sender As Object, ByVal e As AxSTOCKCHARTXLib._DStockChartXEvents_EnumIndicatorEvent) Handles StockChartX1.EnumIndicator
+        cboIndicators.Items.Add(e.indicatorName)
+    End Sub
+
+    Private Sub StockChartX1_EnumPriceStyle(ByVal sender As Object, ByVal e As AxSTOCKCHARTXLib._DStockChartXEvents_EnumPriceStyleEvent) Handles StockChartX1.EnumPriceStyle
+        cboPriceStyles.Items.Add(e.priceStyleName)
+    End Sub
+
+    Private Sub mnuSeriesNames_Click(sender As Object, e As EventArgs) Handles mnuSeriesNames.Click
+        StockChartX1.EnumSeries()
+    End Sub
+
+    Private Sub StockChartX1_EnumSeriesEvent(sender As Object, e As AxSTOCKCHARTXLib._DStockChartXEvents_EnumSeriesEvent) Handles StockChartX1.EnumSeriesEvent
+        ' The series type is shown as its numeric enum value.
+        MsgBox("Name: " & e.name & Chr(13) & Chr(10) & "Panel: " & CStr(e.panel) & Chr(13) & Chr(10) & "Series Type: " & CStr(CInt(e.typeOfSeries)), vbOKOnly)
+    End Sub
+
+    Private Sub mnuTrendLine_Click_1(sender As Object, e As EventArgs) Handles mnuTrendLine.Click
+        StockChartX1.AddUserTrendLine(CStr(Now))
+    End Sub
+
+    Private Sub mnuEllipse_Click(sender As Object, e As EventArgs) Handles mnuEllipse.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.Ellipse, CStr(Now))
+    End Sub
+
+    Private Sub mnuRectangle_Click(sender As Object, e As EventArgs) Handles mnuRectangle.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.Rectangle, CStr(Now))
+    End Sub
+
+    Private Sub mnuSolidRectangle_Click(sender As Object, e As EventArgs) Handles mnuSolidRectangle.Click
+        Dim Name As String
+        ' This fixed name is matched in UserDrawingComplete, which makes this rectangle solid and
+        ' sends it to the back. Studies drawn with other names are not changed.
+        Name = "Test z-Order Back"
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.Rectangle, Name)
+    End Sub
+
+    Private Sub mnuSpeedLines_Click(sender As Object, e As EventArgs) Handles mnuSpeedLines.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.SpeedLines, CStr(Now))
+    End Sub
+
+    Private Sub mnuGannFan_Click(sender As Object, e As EventArgs) Handles mnuGannFan.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.GannFan, CStr(Now))
+    End Sub
+
+    Private Sub mnuFibonacciArcs_Click(sender As Object, e As EventArgs) Handles mnuFibonacciArcs.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.FibonacciArcs, CStr(Now))
+    End Sub
+
+    Private Sub mnuFibonacciFan_Click(sender As Object, e As EventArgs) Handles mnuFibonacciFan.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.FibonacciFan, CStr(Now))
+    End Sub
+
+    Private Sub mnuFibonacciRetracements_Click(sender As Object, e As EventArgs) Handles mnuFibonacciRetracements.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.FibonacciRetracements, CStr(Now))
+    End Sub
+
+    Private Sub mnuFibonacciTimeZones_Click(sender As Object, e As EventArgs) Handles mnuFibonacciTimeZones.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.FibonacciTimeZones, CStr(Now))
+    End Sub
+
+    Private Sub mnuTironeLevels_Click(sender As Object, e As EventArgs) Handles mnuTironeLevels.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.TironeLevels, CStr(Now))
+    End Sub
+
+    Private Sub mnuQuadrantLines_Click(sender As Object, e As EventArgs) Handles mnuQuadrantLines.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.QuadrantLines, CStr(Now))
+    End Sub
+
+    Private Sub mnuRaffRegression_Click(sender As Object, e As EventArgs) Handles mnuRaffRegression.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.RaffRegression, CStr(Now))
+    End Sub
+
+    Private Sub mnuErrorChannels_Click(sender As Object, e As EventArgs) Handles mnuErrorChannels.Click
+        StockChartX1.DrawLineStudy(STOCKCHARTXLib.StudyType.ErrorChannels, CStr(Now))
+    End Sub
+
+
+    Private Function LoadData(ByRef FileName As String) As Boolean
+        Dim FileNumber As Integer
+
+        FileNumber = FreeFile()
+        On Error GoTo L0
+        ' Each record is six comma-separated fields read in order: date, open, high, low, close
+        ' and volume.
+        FileOpen(FileNumber, FileName, OpenMode.Input)
+
+        ReDim Data(0)
+
+        Dim Date1 As String
+        Dim OpenPrice As Double
+        Dim HighPrice As Double
+        Dim LowPrice As Double
+        Dim ClosePrice As Double
+        Dim Volume As Double
+
+        While EOF(FileNumber) = False
+            'Load Dates And Prices
+            Input(FileNumber, Date1)
+            Input(FileNumber, OpenPrice)
+            Input(FileNumber, HighPrice)
+            Input(FileNumber, LowPrice)
+            Input(FileNumber, ClosePrice)
+            Input(FileNumber, Volume)
+
+            Data(UBound(Data)).jDate = GetJDate(Date1)
+            Data(UBound(Data)).OpenPrice = OpenPrice
+            Data(UBound(Data)).HighPrice = HighPrice
+            Data(UBound(Data)).LowPrice = LowPrice
+            Data(UBound(Data)).ClosePrice = ClosePrice
+            ' Volume is stored in millions to match the "M" postfix set below. For example,
+            ' 25,000,000 is stored as 25.
+            Data(UBound(Data)).Volume = Volume / 1000000.0#
+            ' The array grows after every record. When the loop ends, Data therefore always has
+            ' one more element than there are records, and that last element is left at zero.
+            ReDim Preserve Data(UBound(Data) + 1)
+        End While
+
+        'Use "M" for millions
+        StockChartX1.VolumePostfixLetter = "M"
+
+        FileClose(FileNumber)
+        LoadData = True
+
+
+        Exit Function
+L0:
+        LoadData = False
+    End Function
+
+    Private Sub LoadChart(ByRef Symbol As String)
+        StockChartX1.Symbol = Symbol
+
+        ' MSFT's open-high-low-close prices and volume
+        Dim MainPanel As Short
+        MainPanel = StockChartX1.AddChartPanel()
+        ' All four price series share MainPanel. Together they form the candles.
+        StockChartX1.AddSeries(Symbol & ".open", STOCKCHARTXLib.SeriesType.CandleSeries, MainPanel)
+        StockChartX1.AddSeries(Symbol & ".high", STOCKCHARTXLib.SeriesType.CandleSeries, MainPanel)
+        StockChartX1.AddSeries(Symbol & ".low", STOCKCHARTXLib.SeriesType.CandleSeries, MainPanel)
+        StockChartX1.AddSeries(Symbol & ".close", STOCKCHARTXLib.SeriesType.CandleSeries, MainPanel)
+        ' ToOle converts the .NET color to the OLE color value the control expects.
+        StockChartX1.set_SeriesColor(Symbol & ".close", System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Lime))
+
+        Dim Panel1 As Short
+        Panel1 = StockChartX1.AddChartPanel()
+        StockChartX1.AddSeries(Symbol & ".volume", STOCKCHARTXLib.SeriesType.HistogramSeries, Panel1)
+        StockChartX1.set_SeriesColor(Symbol & ".volume", System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Blue))
+        StockChartX1.set_SeriesWeight(Symbol & ".volume", 3)
+
+        ' Sets the top Y of panel 1 to 80% of the control's height. For example, a height of 500
+        ' gives 400.
+        StockChartX1.set_PanelY1(1, CInt(StockChartX1.Height * 0.8))
+
+        Dim r As Short
+        ' Only the first half of Data is appended. With UBound(Data) = 100, records 0 through 50
+        ' are added. The bound is a Double that is converted to Short for the loop.
+        For r = 0 To UBound(Data) / 2
+            StockChartX1.AppendValue(Symbol & ".open", Data(r).jDate, Data(r).OpenPrice)
+            StockChartX1.AppendValue(Symbol & ".high", Data(r).jDate, Data(r).HighPrice)
+            StockChartX1.AppendValue(Symbol & ".low", Data(r).jDate, Data(r).LowPrice)
+            StockChartX1.AppendValue(Symbol & ".close", Data(r).jDate, Data(r).ClosePrice)
+            StockChartX1.AppendValue(Symbol & ".volume", Data(r).jDate, Data(r).Volume)
+        Next
+
+        ' This is the index of the first record that was not appended. With UBound(Data) = 100, it
+        ' is 100 / 2 + 1 = 51.
+        currentBar = UBound(Data) / 2 + 1
+
+        ' Set "3-D" style
+        StockChartX1.ThreeDStyle = True
+        StockChartX1.UpColor = System.Drawing.Color.Lime
+        StockChartX1.DownColor = System.Drawing.Color.Red
+
+        StockChartX1.DisplayTitles = True
+
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Private Sub mnuCustomIndicator_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuCustomIndicator.Click
+
+        On Error GoTo L0
+        'Add Custom Indicator Example Panel 1
+        Dim Panel4 As Long
+        Panel4 = StockChartX1.AddChartPanel()
+
+        Dim ind As Long
+        ind = 62
+        Dim Str1 As String
+        Str1 = "Custom indicator"
+        Dim SeriesNumber As Long
+        ' One more than the number of indicators of this type already present. This number makes
+        ' each name distinct. For example, one existing indicator gives "Custom indicator 2", and
+        ' the first one keeps the bare name.
+        SeriesNumber = StockChartX1.GetIndicatorCountByType(ind) + 1
+        If SeriesNumber > 1 Then Str1 = Str1 & " " & SeriesNumber
+
+        ' Add "serverless" custom indicator to panel4
+        StockChartX1.AddIndicatorSeries(ind, Str1, Panel4, True)
+
+        ' Add custom indicator custom properties
+        StockChartX1.AddCustomIndDlgIndPropInt(Str1, STOCKCHARTXLib.ParamType.DlgInt, 10)
+        StockChartX1.AddCustomIndDlgIndPropInt(Str1, STOCKCHARTXLib.ParamType.DlgSelect, 12)
+        StockChartX1.AddCustomIndDlgIndPropStr(Str1, STOCKCHARTXLib.ParamType.DlgText, "")
+        StockChartX1.AddCustomIndDlgIndPropDbl(Str1, STOCKCHARTXLib.ParamType.DlgUpdown, 16.0#)
+
+        ' Init custom indicator data. This data never recalculates in our case
+        ' because array size is not changed. The SetCustomIndicatorData() will also force pannel update.
+        Dim ind_data() As Double
+        ' This gives 14 elements, indices 0 to 13. Indices 6 and 12 are never assigned and stay 0.
+        ReDim Preserve ind_data(13)
+        ind_data(0) = 3.5#
+        ind_data(1) = 78.98#
+        ind_data(2) = 23.97#
+        ind_data(3) = 98.54#
+        ind_data(4) = 56.87#
+        ind_data(5) = 1.4#
+        ind_data(7) = 8.9#
+        ind_data(8) = 9.32#
+        ind_data(9) = 34.87#
+        ind_data(10) = 21.8#
+        ind_data(11) = -4.78#
+        ind_data(13) = 45.12#
+
+        ' Set custom data
+        StockChartX1.SetCustomIndicatorData(Str1, ind_data, False)
+
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Information, "Error:")
+    End Sub
+
+    Private Sub StockChartX1_CustomIndicatorNeedData(ByVal sender As Object, ByVal e As AxSTOCKCHARTXLib._DStockChartXEvents_CustomIndicatorNeedDataEvent) Handles StockChartX1.CustomIndicatorNeedData
+        Dim v_data() As Double
+        ' Process only our custom indicator
+        If e.indicatorName = "Custom indicator 2" Then
+            ' Here we just generate new random data. Note that array size was changed.
+            ' Data recalculation will be performed during SetCustomIndicatorData() and panel update.
+            Dim t As Integer
+            ReDim Preserve v_data(13)
+
+            Randomize()
+
+            ' If get_IndPropInt raises an error, that element's assignment is skipped and the
+            ' element stays 0.
+            On Error Resume Next
+            For t = 0 To 13
+                v_data(t) = Rnd() * StockChartX1.get_IndPropInt("Custom Indicator 2", 2)
+            Next t
+
+            ' Passing True here asks for recalculation. Passing False in mnuCustomIndicator_Click
+            ' does not.
+            StockChartX1.SetCustomIndicatorData(e.indicatorName, v_data, True)
+        End If
+    End Sub
+
+    Private Sub StockChartX1_UserDrawingComplete(ByVal sender As Object, ByVal e As AxSTOCKCHARTXLib._DStockChartXEvents_UserDrawingCompleteEvent) Handles StockChartX1.UserDrawingComplete
+        Dim Name As String
+        Name = "Test z-Order Back"
+
+        ' Both the study type and the exact name must match. A rectangle drawn from
+        ' mnuRectangle_Click gets a time-based name and is not affected.
+        If e.studyType = STOCKCHARTXLib.StudyType.Rectangle And e.name = Name Then
+            StockChartX1.set_ObjectFillStyle(Name, STOCKCHARTXLib.ObjectType.LineStudy, STOCKCHARTXLib.FillStyle.Solid)
+            StockChartX1.set_ObjectZOrder(Name, STOCKCHARTXLib.ObjectType.LineStudy, STOCKCHARTXLib.ZOrder.Back)
+        End If
+    End Sub
+
+    Public Function GetJDate(ByVal szDate As String) As Double
+        Dim dtTime As DateTime
+        Dim nHour As Short
+        Dim nMin As Short
+        Dim nSec As Short
+
+        On Error GoTo L0
+
+        dtTime = DateTime.Parse(szDate)
+
+        nHour = dtTime.Hour
+        nMin = dtTime.Minute
+        nSec = dtTime.Second
+        ' A date-only string parses to midnight. Hour 0 is passed on as 12, so those dates become
+        ' noon.
+        If (nHour = 0) Then nHour = 12
+
+        ' The Julian date goes through CStr and then CDbl. Both conversions use the current
+        ' culture.
+        szDate = CStr(StockChartX1.ToJulianDate(dtTime.Year, dtTime.Month, dtTime.Day, nHour, nMin, nSec))
+
+        Return CDbl(szDate)
+
+' If parsing or conversion fails, control reaches here and the function returns the Double default
+' of 0. That is why BC42105 is disabled for this file.
+L0:
+        Debug.WriteLine("GetJDate Error: " & Err.Description)
+    End Function
+
+    Private Sub LogEvent(ByRef Description As String)
+        ' Entries are trimmed from the bottom, so the oldest go first. The list holds at most 21
+        ' entries after the insert, with the newest at the top.
+        Do While lstEvents.Items.Count > 20
+            lstEvents.Items.RemoveAt(lstEvents.Items.Count - 1)
+        Loop
+        lstEvents.Items.Insert(0, Description)
+    End Sub
+
+
+    Function OpenLoadDialog(Optional ByVal Filter As String = "") As String
+        Dim Dlg As New OpenFileDialog
+        With Dlg
+            If Filter <> "" Then
+                .Filter = Filter
+            Else
+                .Filter = "Stock Chart Files|*.scf"
+            End If
+
+            .Title = "Open"
+            .CheckFileExists = True
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+            ' The dialog result is not checked. The caller receives FileName whether the user
+            ' confirmed or cancelled.
+            .ShowDialog()
+            ' FileName is read after Dispose.
+            .Dispose()
+            Return .FileName
+        End With
+    End Function
+
+    Function OpenSaveDialog(Optional ByVal Filter As String = "") As String
+        Dim Dlg As New SaveFileDialog
+
+        With Dlg
+            If Filter <> "" Then
+                .Filter = Filter
+            Else
+                .Filter = "Stock Chart Files|*.scf"
+            End If
+
+            .Title = "Save"
+
+            .CheckFileExists = False
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+            ' The dialog result is not checked. The caller receives FileName whether the user
+            ' confirmed or cancelled.
+            .ShowDialog()
+            .Dispose()
+            Return .FileName
+        End With
+    End Function
+
+    Function GetColor() As System.Drawing.Color
+        Dim SaveDlg As New System.Windows.Forms.SaveFileDialog()
+        Dim ColorDlg As New System.Windows.Forms.ColorDialog()
+        ColorDlg.ShowDialog()
+        ColorDlg.Dispose()
+        GetColor = ColorDlg.Color
+    End Function
+
+End Class
+#Enable Warning BC42105 'Function doesn't return a value on all code paths
