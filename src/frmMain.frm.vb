@@ -542,5 +542,23 @@ L0:
         GetColor = ColorDlg.Color
     End Function
 
+    Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        mnuReload_Click(eventSender, eventArgs)
+        StockChartX1.EnumIndicators()
+        StockChartX1.EnumPriceStyles()
+    End Sub
+
+    Public Sub mnuReload_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReload.Popup
+        mnuReload_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuReload_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuReload.Click
+        StockChartX1.ClearAll()
+        If Not LoadData(Environment.CurrentDirectory & "\msft.txt") Then
+            MsgBox("Could not load " & Environment.CurrentDirectory & "\msft.txt", MsgBoxStyle.Exclamation, "Error")
+            Exit Sub
+        End If
+        LoadChart("msft")
+    End Sub
+
 End Class
 #Enable Warning BC42105 'Function doesn't return a value on all code paths
