@@ -560,5 +560,45 @@ L0:
         LoadChart("msft")
     End Sub
 
+    Public Sub mnuPrint_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuPrint.Popup
+        mnuPrint_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuPrint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuPrint.Click
+        StockChartX1.PrintChart()
+    End Sub
+
+    Public Sub mnuSaveBitmap_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSaveBitmap.Popup
+        mnuSaveBitmap_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSaveBitmap_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSaveBitmap.Click
+        On Error GoTo L0
+        StockChartX1.SaveChartBitmap(OpenSaveDialog("Bitmap Files|*.bmp"))
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuExit_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuExit.Popup
+        mnuExit_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+
+    Public Sub mnuAbout_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Popup
+        mnuAbout_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAbout.Click
+        Dim About As New frmHelp
+        About.ShowDialog(Me)
+    End Sub
+
+    Public Sub mnuContents_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuContents.Popup
+        mnuContents_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuContents_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuContents.Click
+        HtmlHelp(Me.Handle.ToInt32(), Environment.CurrentDirectory & "\TA.chm", 0, 0)
+    End Sub
+
 End Class
 #Enable Warning BC42105 'Function doesn't return a value on all code paths
