@@ -35,7 +35,7 @@ Partial Class frmHelp
 		'
 		'txtHelp
 		'
-		Me.txtHelp.AcceptsReturn = True
+		Me.txtHelp.AcceptsReturn = False
 		Me.txtHelp.AutoSize = False
 		Me.txtHelp.BackColor = System.Drawing.SystemColors.Control
 		Me.txtHelp.Cursor = System.Windows.Forms.Cursors.IBeam
