@@ -600,5 +600,160 @@ L0:
         HtmlHelp(Me.Handle.ToInt32(), Environment.CurrentDirectory & "\TA.chm", 0, 0)
     End Sub
 
+    ''' <summary>
+    ''' Flips a menu item's check mark and returns the new state.
+    ''' </summary>
+    Private Function Toggle(ByVal Item As System.Windows.Forms.MenuItem) As Boolean
+        Item.Checked = Not Item.Checked
+        Return Item.Checked
+    End Function
+
+    Public Sub mnuScale_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuScale.Popup
+        mnuScale_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuScale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuScale.Click
+        Dim Index As Short = mnuScale.GetIndex(eventSender)
+        _mnuScale_0.Checked = (Index = 0)
+        _mnuScale_1.Checked = (Index = 1)
+        ' 0 is semi-log, 1 linear.
+        StockChartX1.ScaleType = Index
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuAlign_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAlign.Popup
+        mnuAlign_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuAlign_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAlign.Click
+        Dim Index As Short = mnuAlign.GetIndex(eventSender)
+        _mnuAlign_0.Checked = (Index = 0)
+        _mnuAlign_1.Checked = (Index = 1)
+        ' 0 is right, 1 left.
+        StockChartX1.ScaleAlignment = Index
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuGrid_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGrid.Popup
+        mnuGrid_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuGrid_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGrid.Click
+        If mnuGrid.GetIndex(eventSender) = 0 Then
+            StockChartX1.XGrid = Toggle(_mnuGrid_0)
+        Else
+            StockChartX1.YGrid = Toggle(_mnuGrid_1)
+        End If
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuScaleDecimals_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuScaleDecimals.Popup
+        mnuScaleDecimals_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuScaleDecimals_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuScaleDecimals.Click
+        On Error GoTo L0
+        Dim Value As String
+        Value = InputBox("Number of decimals on the scale", "Scale Decimals", CStr(StockChartX1.ScalePrecision))
+        If Value = "" Then Exit Sub
+        StockChartX1.ScalePrecision = CInt(Value)
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuRightDrawingSpace_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRightDrawingSpace.Popup
+        mnuRightDrawingSpace_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuRightDrawingSpace_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRightDrawingSpace.Click
+        On Error GoTo L0
+        Dim Value As String
+        Value = InputBox("Records of space on the right", "Right Drawing Space", CStr(StockChartX1.RightDrawingSpace))
+        If Value = "" Then Exit Sub
+        StockChartX1.RightDrawingSpace = CInt(Value)
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuRealtime_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRealtime.Popup
+        mnuRealtime_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuRealtime_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRealtime.Click
+        StockChartX1.RealTimeXLabels = Toggle(mnuRealtime)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuRecordLabels_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRecordLabels.Popup
+        mnuRecordLabels_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuRecordLabels_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuRecordLabels.Click
+        StockChartX1.ShowRecordsForXLabels = Toggle(mnuRecordLabels)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuSeperators_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeperators.Popup
+        mnuSeperators_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSeperators_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeperators.Click
+        StockChartX1.PanelSeparators = Toggle(mnuSeperators)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuSeperatorBorders_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeperatorBorders.Popup
+        mnuSeperatorBorders_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSeperatorBorders_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeperatorBorders.Click
+        StockChartX1.PanelBorders = Toggle(mnuSeperatorBorders)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuTitles_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTitles.Popup
+        mnuTitles_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuTitles_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTitles.Click
+        StockChartX1.DisplayTitles = Toggle(mnuTitles)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuLeftClickValuePanel_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLeftClickValuePanel.Popup
+        mnuLeftClickValuePanel_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuLeftClickValuePanel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLeftClickValuePanel.Click
+        StockChartX1.ValuePanel = Toggle(mnuLeftClickValuePanel)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuSetYScale_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSetYScale.Popup
+        mnuSetYScale_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSetYScale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSetYScale.Click
+        On Error GoTo L0
+        Dim Max, Min As String
+        Max = InputBox("Highest value of the price scale", "Set Y Scale", CStr(StockChartX1.GetMaxValue("msft.high")))
+        If Max = "" Then Exit Sub
+        Min = InputBox("Lowest value of the price scale", "Set Y Scale", CStr(StockChartX1.GetMinValue("msft.low")))
+        If Min = "" Then Exit Sub
+        StockChartX1.SetYScale(StockChartX1.GetPanelBySeriesName("msft.close"), CDbl(Max), CDbl(Min))
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuResetYScale_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuResetYScale.Popup
+        mnuResetYScale_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuResetYScale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuResetYScale.Click
+        StockChartX1.ResetYScale(StockChartX1.GetPanelBySeriesName("msft.close"))
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuCrosshairs_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCrosshairs.Popup
+        mnuCrosshairs_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuCrosshairs_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCrosshairs.Click
+        StockChartX1.CrossHairs = Toggle(mnuCrosshairs)
+        StockChartX1.CtlUpdate()
+    End Sub
+
 End Class
 #Enable Warning BC42105 'Function doesn't return a value on all code paths
