@@ -755,5 +755,166 @@ L0:
         StockChartX1.CtlUpdate()
     End Sub
 
+    Public Sub mnuAddHorizontalLine_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddHorizontalLine.Popup
+        mnuAddHorizontalLine_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuAddHorizontalLine_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddHorizontalLine.Click
+        On Error GoTo L0
+        Dim Price As String
+        Price = InputBox("Price of the line", "Add Horizontal Line", CStr(StockChartX1.GetValue("msft.close", StockChartX1.LastVisibleRecord)))
+        If Price = "" Then Exit Sub
+        StockChartX1.AddHorizontalLine(StockChartX1.GetPanelBySeriesName("msft.close"), CDbl(Price))
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuAddText_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddText.Popup
+        mnuAddText_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuAddText_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddText.Click
+        Dim Text As String
+        Text = InputBox("Text to place on the chart with the mouse", "Add Text Object")
+        If Text = "" Then Exit Sub
+        StockChartX1.AddUserText(Text)
+    End Sub
+
+    Public Sub mnuForeColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuForeColor.Popup
+        mnuForeColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuForeColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuForeColor.Click
+        StockChartX1.ForeColor = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuBackColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBackColor.Popup
+        mnuBackColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuBackColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBackColor.Click
+        StockChartX1.BackColor = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuGridColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGridColor.Popup
+        mnuGridColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuGridColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGridColor.Click
+        StockChartX1.GridColor = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuUpColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuUpColor.Popup
+        mnuUpColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuUpColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuUpColor.Click
+        StockChartX1.UpColor = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuDownColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDownColor.Popup
+        mnuDownColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuDownColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDownColor.Click
+        StockChartX1.DownColor = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuSeriesColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeriesColor.Popup
+        mnuSeriesColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSeriesColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeriesColor.Click
+        StockChartX1.set_SeriesColor("msft.close", ToOle(GetColor()))
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuBarColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBarColor.Popup
+        mnuBarColor_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuBarColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBarColor.Click
+        On Error GoTo L0
+        ' The bar under the mouse.
+        StockChartX1.set_BarColor(m_record, "msft.close", ToOle(GetColor()))
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub MenuItem1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem1.Click
+        StockChartX1.GradientTop = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuGradientBottom_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGradientBottom.Click
+        StockChartX1.GradientBottom = GetColor()
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuGradientValueView_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGradientValueView.Click
+        StockChartX1.GradientValueView = Toggle(mnuGradientValueView)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuSeriesUpDownColors_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeriesUpDownColors.Click
+        StockChartX1.set_SeriesUpColor("msft.close", ToOle(GetColor()))
+        StockChartX1.set_SeriesDownColor("msft.close", ToOle(GetColor()))
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuWickWidth_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuWickWidth.Popup
+        mnuWickWidth_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuWickWidth_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuWickWidth.Click
+        On Error GoTo L0
+        Dim Value As String
+        Value = InputBox("Width of the candle wicks", "Candle Wick Width", CStr(StockChartX1.WickWidth))
+        If Value = "" Then Exit Sub
+        StockChartX1.WickWidth = CInt(Value)
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuThreeD_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuThreeD.Popup
+        mnuThreeD_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuThreeD_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuThreeD.Click
+        StockChartX1.ThreeDStyle = Toggle(mnuThreeD)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuBarStyle_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBarStyle.Popup
+        mnuBarStyle_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuBarStyle_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBarStyle.Click
+        Dim Index As Short = mnuBarStyle.GetIndex(eventSender)
+        _mnuBarStyle_0.Checked = (Index = 0)
+        _mnuBarStyle_1.Checked = (Index = 1)
+        Dim Style As STOCKCHARTXLib.SeriesType = STOCKCHARTXLib.SeriesType.CandleSeries
+        If Index = 0 Then Style = STOCKCHARTXLib.SeriesType.PriceSeries
+        For Each Part As String In New String() {".open", ".high", ".low", ".close"}
+            StockChartX1.set_SeriesType("msft" & Part, Style)
+        Next
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuWideCandles_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuWideCandles.Popup
+        mnuWideCandles_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuWideCandles_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuWideCandles.Click
+        StockChartX1.WideCandles = Toggle(mnuWideCandles)
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Public Sub mnuDarvasBoxes_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDarvasBoxes.Popup
+        mnuDarvasBoxes_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuDarvasBoxes_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDarvasBoxes.Click
+        StockChartX1.DarvasBoxes = Toggle(mnuDarvasBoxes)
+        StockChartX1.CtlUpdate()
+    End Sub
+
 End Class
 #Enable Warning BC42105 'Function doesn't return a value on all code paths

@@ -100,13 +100,11 @@ Public Class ChartJobsTests
 
     <Fact>
     Public Sub TheSolidRectangleIsFilledBehindTheCandles()
-        Dim File = Path.Combine(Path.GetTempPath(), "chart-test.bmp")
         Using Main = StartMain()
             Dim Chart = Main.StockChartX1
             Main.mnuSolidRectangle.PerformClick()
             Drag(Main, At(Main, 20, 29), At(Main, 40, 25))
-            Chart.SaveChartBitmap(File)
-            Using Picture As New Bitmap(File)
+            Using Picture = Drawn(Main)
                 Dim Inside = New Point((At(Main, 29, 0).X + At(Main, 30, 0).X) \ 2, At(Main, 29, 26.5).Y), Candle = At(Main, 30, (Chart.GetValue("msft.open", 30) + Chart.GetValue("msft.close", 30)) / 2)
                 Assert.Equal(Color.LightSteelBlue.ToArgb(), Picture.GetPixel(Inside.X, Inside.Y).ToArgb())
                 Assert.NotEqual(Color.LightSteelBlue.ToArgb(), Picture.GetPixel(Candle.X, Candle.Y).ToArgb())

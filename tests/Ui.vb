@@ -71,6 +71,14 @@ Friend Module Ui
                End Sub
     End Function
 
+    ' Sets the colour dialog's colour, and confirms.
+    Friend Function Picking(Wanted As Color) As Action(Of Form)
+        Return Sub(Dialog)
+                   CType(Dialog.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog), ColorDialog).Color = Wanted
+                   Press(Dialog, "OK")
+               End Sub
+    End Function
+
     Private Sub Press(Dialog As Form, Caption As String)
         Dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Caption).PerformClick()
     End Sub
@@ -84,11 +92,19 @@ Friend Module Ui
         Return Main.StockChartX1.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.StockChartX1, Args)
     End Function
 
+    ' The chart as it is drawn now.
+    Friend Function Drawn(Main As frmMain) As Bitmap
+        Dim File = IO.Path.Combine(IO.Path.GetTempPath(), "chart-drawn.bmp")
+        Main.StockChartX1.SaveChartBitmap(File)
+        Return New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(File)))
+    End Function
+
     ' Sends the chart a mouse event, as the window system does.
     Friend Sub Mouse(Main As frmMain, EventName As String, Button As MouseButtons, Location As Point)
         GetType(Control).GetMethod("On" & EventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.StockChartX1, {New MouseEventArgs(Button, 1, Location.X, Location.Y, 0)})
         Application.DoEvents()
     End Sub
+
 
     Friend Sub Drag(Main As frmMain, Start As Point, Finish As Point)
         Mouse(Main, "MouseDown", MouseButtons.Left, Start)

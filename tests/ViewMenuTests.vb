@@ -1,4 +1,3 @@
-Imports System.IO
 Imports STOCKCHARTXLib
 
 ' The View menu.
@@ -42,16 +41,14 @@ Public Class ViewMenuTests
 
     <Fact>
     Public Sub RealtimeModeShowsTheLastTick()
-        Dim Picture = Path.Combine(Path.GetTempPath(), "chart-realtime.bmp")
         Using Main = StartMain()
             Dim Chart = Main.StockChartX1
             Dim Tick = New Point(Chart.Width - 20, At(Main, 70, Chart.GetValue("msft.close", 70)).Y)
             For Each Shown In {True, False}
                 Main.mnuRealtime.PerformClick()
                 Assert.Equal(Shown, Main.mnuRealtime.Checked)
-                Chart.SaveChartBitmap(Picture)
-                Using Drawn As New Bitmap(Picture)
-                    Assert.Equal(Shown, Drawn.GetPixel(Tick.X, Tick.Y).ToArgb() = Color.Black.ToArgb())
+                Using Picture = Drawn(Main)
+                    Assert.Equal(Shown, Picture.GetPixel(Tick.X, Tick.Y).ToArgb() = Color.Black.ToArgb())
                 End Using
             Next
         End Using
