@@ -916,5 +916,113 @@ L0:
         StockChartX1.CtlUpdate()
     End Sub
 
+    Public Sub mnuGetMax_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMax.Popup
+        mnuGetMax_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuGetMax_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMax.Click
+        MsgBox("Highest high: " & CStr(StockChartX1.GetMaxValue("msft.high")), MsgBoxStyle.Information, "Get Max Value")
+    End Sub
+
+    Public Sub mnuGetMin_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMin.Popup
+        mnuGetMin_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuGetMin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMin.Click
+        MsgBox("Lowest low: " & CStr(StockChartX1.GetMinValue("msft.low")), MsgBoxStyle.Information, "Get Min Value")
+    End Sub
+
+    Public Sub mnuGetSeriesValue_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetSeriesValue.Popup
+        mnuGetSeriesValue_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuGetSeriesValue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetSeriesValue.Click
+        On Error GoTo L0
+        ' The record last under the mouse.
+        MsgBox("msft.close at record " & CStr(m_record) & ": " & CStr(StockChartX1.GetValue("msft.close", m_record)), MsgBoxStyle.Information, "Get Series Value")
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuSetValue_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSetValue.Popup
+        mnuSetValue_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuSetValue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSetValue.Click
+        On Error GoTo L0
+        Dim Value As String
+        Value = InputBox("New value of msft.close at record " & CStr(m_record), "Set Series Value", CStr(StockChartX1.GetValue("msft.close", m_record)))
+        If Value = "" Then Exit Sub
+        StockChartX1.SetValue("msft.close", m_record, CDbl(Value))
+        StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Public Sub mnuIndicatorValue_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuIndicatorValue.Popup
+        mnuIndicatorValue_Click(eventSender, eventArgs)
+    End Sub
+    Public Sub mnuIndicatorValue_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuIndicatorValue.Click
+        On Error GoTo L0
+        Dim Name As String
+        Name = InputBox("Name of the indicator", "Get Indicator Value")
+        If Name = "" Then Exit Sub
+        MsgBox(Name & " at record " & CStr(m_record) & ": " & CStr(StockChartX1.GetValue(Name, m_record)), MsgBoxStyle.Information, "Get Indicator Value")
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
+    End Sub
+
+    Private Sub cmdLeft_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLeft.Click
+        StockChartX1.ScrollLeft(1)
+    End Sub
+
+    Private Sub cmdRight_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRight.Click
+        StockChartX1.ScrollRight(1)
+    End Sub
+
+    Private Sub cmdZoomIn_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdZoomIn.Click
+        StockChartX1.ZoomIn(5)
+    End Sub
+
+    Private Sub cmdZoomOut_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdZoomOut.Click
+        StockChartX1.ZoomOut(5)
+    End Sub
+
+    Private Sub cmdUserZoom_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUserZoom.Click
+        ' The user drags the range to show.
+        StockChartX1.ZoomUserDefined()
+    End Sub
+
+    Private Sub cmdUnZoom_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdUnZoom.Click
+        StockChartX1.ResetZoom()
+    End Sub
+
+    Private Sub cmdAddNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddNew.Click
+        ' The last element of Data is the empty one that LoadData leaves after the records.
+        If currentBar >= UBound(Data) Then
+            MsgBox("There is no more data.", MsgBoxStyle.Information, "Add New Bar")
+            Exit Sub
+        End If
+        StockChartX1.AppendValue("msft.open", Data(currentBar).jDate, Data(currentBar).OpenPrice)
+        StockChartX1.AppendValue("msft.high", Data(currentBar).jDate, Data(currentBar).HighPrice)
+        StockChartX1.AppendValue("msft.low", Data(currentBar).jDate, Data(currentBar).LowPrice)
+        StockChartX1.AppendValue("msft.close", Data(currentBar).jDate, Data(currentBar).ClosePrice)
+        StockChartX1.AppendValue("msft.volume", Data(currentBar).jDate, Data(currentBar).Volume)
+        currentBar = currentBar + 1
+        StockChartX1.CtlUpdate()
+    End Sub
+
+    Private Sub cmdIndicator_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdIndicator.Click
+        If cboIndicators.SelectedIndex = -1 Then
+            MsgBox("Select an indicator first.", MsgBoxStyle.Information, "Add Indicator")
+            Exit Sub
+        End If
+        ' Numbered like the custom indicator: the first keeps the bare name.
+        Dim Name As String = cboIndicators.Text
+        Dim SeriesNumber As Integer = StockChartX1.GetIndicatorCountByType(cboIndicators.SelectedIndex) + 1
+        If SeriesNumber > 1 Then Name = Name & " " & SeriesNumber
+        StockChartX1.AddIndicatorSeries(cboIndicators.SelectedIndex, Name, StockChartX1.AddChartPanel(), True)
+        StockChartX1.CtlUpdate()
+    End Sub
+
 End Class
 #Enable Warning BC42105 'Function doesn't return a value on all code paths
