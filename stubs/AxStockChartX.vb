@@ -690,8 +690,9 @@ Namespace Global.AxSTOCKCHARTXLib
                 If Double.IsNaN(v) Then Continue For
                 Dim top = YOf(p, v), bottom = top
                 If IsClose(s) Then
-                    top = YOf(p, ValueOf(PriceParts(s)(1), r))
-                    bottom = YOf(p, ValueOf(PriceParts(s)(2), r))
+                    Dim parts = PriceParts(s)
+                    top = YOf(p, ValueOf(parts(1), r))
+                    bottom = YOf(p, ValueOf(parts(2), r))
                 ElseIf s.Type = SeriesType.HistogramSeries Then
                     bottom = YOf(p, 0)
                 End If
@@ -818,13 +819,14 @@ Namespace Global.AxSTOCKCHARTXLib
         End Sub
 
         Private Sub DrawSeries(g As Graphics, s As ChartSeries)
-            Dim w = SlotWidth(), half = CSng(w * If(WideCandles, 0.45, 0.3))
+            Dim w = SlotWidth(), half = CSng(w * If(WideCandles, 0.45, 0.3)), close = IsClose(s)
+            Dim parts = If(close, PriceParts(s), Nothing)
             Using pen As New Pen(Color.FromArgb(s.Color), s.Weight)
                 For r = Math.Max(0, FirstVisibleRecord) To Math.Min(LastVisibleRecord, s.Values.Count - 1)
                     Dim v = s.Values(r), x = XOf(r), y = YOf(s.Panel, v)
                     If Double.IsNaN(v) Then Continue For
-                    If IsClose(s) Then
-                        Dim parts = PriceParts(s), open = ValueOf(parts(0), r), yOpen = YOf(s.Panel, open)
+                    If close Then
+                        Dim open = ValueOf(parts(0), r), yOpen = YOf(s.Panel, open)
                         Dim yHigh = YOf(s.Panel, ValueOf(parts(1), r)), yLow = YOf(s.Panel, ValueOf(parts(2), r))
                         If s.Type = SeriesType.PriceSeries Then
                             g.DrawLine(pen, x, yHigh, x, yLow)
