@@ -310,6 +310,7 @@ L0:
 
         Exit Function
 L0:
+        FileClose(FileNumber)
         LoadData = False
     End Function
 
@@ -475,10 +476,11 @@ L0:
 
         Return CDbl(szDate)
 
-' If parsing or conversion fails, control reaches here and the function returns the Double default
-' of 0. That is why BC42105 is disabled for this file.
+' If parsing or conversion fails, control reaches here and the error is raised again to the caller.
+' The compiler cannot see that, which is why BC42105 is disabled for this file.
 L0:
         Debug.WriteLine("GetJDate Error: " & Err.Description)
+        Err.Raise(Err.Number, , Err.Description)
     End Function
 
     Private Sub LogEvent(ByRef Description As String)

@@ -32,14 +32,21 @@ Public Class ChartJobsTests
     End Sub
 
     <Fact>
-    Public Sub ReloadReportsAMissingTestFile()
+    Public Sub ReloadReportsAMissingOrMalformedTestFileAndClosesIt()
         Using Main = StartMain()
-            Dim Folder = Environment.CurrentDirectory
+            Dim Folder = Environment.CurrentDirectory, Bad = Path.Combine(Path.GetTempPath(), "msft.txt")
             Environment.CurrentDirectory = Path.GetTempPath()
-            Dim Clock = Answer(AddressOf Ok)
+            File.Delete(Bad)
+            Dim Clock = Answer(AddressOf Ok, AddressOf Ok, AddressOf Ok)
             Main.mnuReload.PerformClick()
+            For Each Content In {"2004-01-02,27.5", "2004-01-02,27.5,27.56,27.03,27.29,2" & vbLf & "2004-13-45,27,28,26,27,1"}
+                File.WriteAllText(Bad, Content)
+                Main.mnuReload.PerformClick()
+            Next
+            File.Delete(Bad)
             Environment.CurrentDirectory = Folder
-            Assert.StartsWith("Could not load", Messages.Single())
+            Assert.Equal(3, Messages.Count)
+            Assert.All(Messages, Sub(Message) Assert.StartsWith("Could not load", Message))
         End Using
     End Sub
 
