@@ -24,7 +24,8 @@ Partial Friend Class frmMain
     End Sub
     Public Sub mnuSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSave.Click
         On Error GoTo L0
-        StockChartX1.SaveFile(OpenSaveDialog())
+        Dim FileName As String = OpenSaveDialog()
+        If FileName <> "" Then StockChartX1.SaveFile(FileName)
         Exit Sub
 L0:
         MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
@@ -35,7 +36,8 @@ L0:
     End Sub
     Public Sub mnuLoad_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuLoad.Click
         On Error GoTo L0
-        StockChartX1.LoadFile(OpenLoadDialog())
+        Dim FileName As String = OpenLoadDialog()
+        If FileName <> "" Then StockChartX1.LoadFile(FileName)
         Exit Sub
 L0:
         MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
@@ -505,8 +507,8 @@ L0:
             .Title = "Open"
             .CheckFileExists = True
             .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-            ' The dialog result is not checked. The caller receives FileName whether the user
-            ' confirmed or cancelled.
+            ' The dialog result is not checked. A cancelled dialog leaves FileName empty, and the
+            ' callers skip an empty name.
             .ShowDialog()
             ' FileName is read after Dispose.
             .Dispose()
@@ -528,8 +530,8 @@ L0:
 
             .CheckFileExists = False
             .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-            ' The dialog result is not checked. The caller receives FileName whether the user
-            ' confirmed or cancelled.
+            ' The dialog result is not checked. A cancelled dialog leaves FileName empty, and the
+            ' callers skip an empty name.
             .ShowDialog()
             .Dispose()
             Return .FileName
@@ -574,7 +576,8 @@ L0:
     End Sub
     Public Sub mnuSaveBitmap_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSaveBitmap.Click
         On Error GoTo L0
-        StockChartX1.SaveChartBitmap(OpenSaveDialog("Bitmap Files|*.bmp"))
+        Dim FileName As String = OpenSaveDialog("Bitmap Files|*.bmp")
+        If FileName <> "" Then StockChartX1.SaveChartBitmap(FileName)
         Exit Sub
 L0:
         MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))

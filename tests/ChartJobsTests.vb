@@ -67,12 +67,12 @@ Public Class ChartJobsTests
     End Sub
 
     <Fact>
-    Public Sub ACancelledFileDialogIsReported()
+    Public Sub ACancelledFileDialogDoesNothing()
         Using Main = StartMain()
-            Dim Clock = Answer(AddressOf Cancel, AddressOf Ok, AddressOf Cancel, AddressOf Ok)
+            Dim Clock = Answer(AddressOf Cancel, AddressOf Cancel)
             Main.mnuSave.PerformClick()
             Main.mnuLoad.PerformClick()
-            Assert.Equal({"No file name was given.", "No file name was given."}, Messages)
+            Assert.Empty(Messages)
         End Using
     End Sub
 

@@ -22,7 +22,7 @@ Public Class FileAndHelpTests
             Dim Clock = Answer(Sub(Dialog)
                                    Assert.Equal("Bitmap Files", Dialog.Controls.OfType(Of ComboBox)().First().Text)
                                    Typing(Target)(Dialog)
-                               End Sub, AddressOf Cancel, AddressOf Ok)
+                               End Sub, AddressOf Cancel)
             Main.mnuSaveBitmap.PerformClick()
             Dim Candle = At(Main, 10, Main.StockChartX1.GetValue("msft.close", 10))
             Using Picture As New Bitmap(Target)
@@ -30,7 +30,7 @@ Public Class FileAndHelpTests
                 Assert.Contains(Picture.GetPixel(Candle.X, Candle.Y).ToArgb(), {Color.Lime.ToArgb(), Color.Red.ToArgb()})
             End Using
             Main.mnuSaveBitmap.PerformClick()
-            Assert.Equal("No file name was given.", Messages.Single())
+            Assert.Empty(Messages)
         End Using
     End Sub
 
