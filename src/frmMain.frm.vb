@@ -748,8 +748,12 @@ L0:
         mnuResetYScale_Click(eventSender, eventArgs)
     End Sub
     Public Sub mnuResetYScale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuResetYScale.Click
+        On Error GoTo L0
         StockChartX1.ResetYScale(StockChartX1.GetPanelBySeriesName("msft.close"))
         StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Public Sub mnuCrosshairs_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCrosshairs.Popup
