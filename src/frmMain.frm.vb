@@ -342,8 +342,8 @@ L0:
 
         Dim r As Short
         ' Only the first half of Data is appended. With UBound(Data) = 100, records 0 through 50
-        ' are added. The bound is a Double that is converted to Short for the loop.
-        For r = 0 To UBound(Data) / 2
+        ' are added. The bound is an integer division, so an odd UBound rounds down.
+        For r = 0 To UBound(Data) \ 2
             StockChartX1.AppendValue(Symbol & ".open", Data(r).jDate, Data(r).OpenPrice)
             StockChartX1.AppendValue(Symbol & ".high", Data(r).jDate, Data(r).HighPrice)
             StockChartX1.AppendValue(Symbol & ".low", Data(r).jDate, Data(r).LowPrice)
@@ -353,7 +353,7 @@ L0:
 
         ' This is the index of the first record that was not appended. With UBound(Data) = 100, it
         ' is 100 / 2 + 1 = 51.
-        currentBar = UBound(Data) / 2 + 1
+        currentBar = UBound(Data) \ 2 + 1
 
         ' Set "3-D" style
         StockChartX1.ThreeDStyle = True

@@ -81,6 +81,15 @@ Public Class DataAndToolbarTests
             Next
             Assert.Equal(139, Chart.LastVisibleRecord)
             Assert.Equal("There is no more data.", Messages.Single())
+            Dim Folder = Environment.CurrentDirectory, Odd = Path.Combine(Path.GetTempPath(), "msft.txt")
+            File.WriteAllLines(Odd, File.ReadLines("msft.txt").Take(137))
+            Environment.CurrentDirectory = Path.GetTempPath()
+            Main.mnuReload.PerformClick()
+            Main.cmdAddNew.PerformClick()
+            Environment.CurrentDirectory = Folder
+            File.Delete(Odd)
+            Assert.Equal(69, Chart.LastVisibleRecord)
+            Assert.Equal(CDbl(File.ReadLines("msft.txt")(69).Split(","c)(4)), Chart.GetValue("msft.close", 69))
         End Using
     End Sub
 
