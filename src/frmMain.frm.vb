@@ -833,8 +833,12 @@ L0:
         mnuSeriesColor_Click(eventSender, eventArgs)
     End Sub
     Public Sub mnuSeriesColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeriesColor.Click
+        On Error GoTo L0
         StockChartX1.set_SeriesColor("msft.close", ToOle(GetColor()))
         StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Public Sub mnuBarColor_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuBarColor.Popup
@@ -866,9 +870,13 @@ L0:
     End Sub
 
     Public Sub mnuSeriesUpDownColors_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSeriesUpDownColors.Click
+        On Error GoTo L0
         StockChartX1.set_SeriesUpColor("msft.close", ToOle(GetColor()))
         StockChartX1.set_SeriesDownColor("msft.close", ToOle(GetColor()))
         StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Public Sub mnuWickWidth_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuWickWidth.Popup
@@ -929,14 +937,22 @@ L0:
         mnuGetMax_Click(eventSender, eventArgs)
     End Sub
     Public Sub mnuGetMax_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMax.Click
+        On Error GoTo L0
         MsgBox("Highest high: " & CStr(StockChartX1.GetMaxValue("msft.high")), MsgBoxStyle.Information, "Get Max Value")
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Public Sub mnuGetMin_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMin.Popup
         mnuGetMin_Click(eventSender, eventArgs)
     End Sub
     Public Sub mnuGetMin_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetMin.Click
+        On Error GoTo L0
         MsgBox("Lowest low: " & CStr(StockChartX1.GetMinValue("msft.low")), MsgBoxStyle.Information, "Get Min Value")
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Public Sub mnuGetSeriesValue_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuGetSeriesValue.Popup
@@ -1006,6 +1022,7 @@ L0:
     End Sub
 
     Private Sub cmdAddNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAddNew.Click
+        On Error GoTo L0
         ' The last element of Data is the empty one that LoadData leaves after the records.
         If currentBar >= UBound(Data) Then
             MsgBox("There is no more data.", MsgBoxStyle.Information, "Add New Bar")
@@ -1018,6 +1035,9 @@ L0:
         StockChartX1.AppendValue("msft.volume", Data(currentBar).jDate, Data(currentBar).Volume)
         currentBar = currentBar + 1
         StockChartX1.CtlUpdate()
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Private Sub cmdIndicator_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdIndicator.Click

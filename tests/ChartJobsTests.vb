@@ -175,6 +175,21 @@ Public Class ChartJobsTests
     End Sub
 
     <Fact>
+    Public Sub ItemsThatNeedTheDeletedPriceSeriesReportAnError()
+        Using Main = StartMain()
+            Dim Clock = Answer(Enumerable.Repeat(Of Action(Of Form))(AddressOf Ok, 8).ToArray())
+            For Each Name In {"msft.close", "msft.high", "msft.low"}
+                Main.StockChartX1.RemoveSeries(Name)
+            Next
+            For Each Item In {Main.mnuResetYScale, Main.mnuGetMax, Main.mnuGetMin, Main.mnuSeriesColor, Main.mnuSeriesUpDownColors}
+                Item.PerformClick()
+            Next
+            Main.cmdAddNew.PerformClick()
+            Assert.Equal(6, Messages.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MouseMovesAndClicksAreShownAndLogged()
         Using Main = StartMain()
             Dim Candle = At(Main, 10, Main.StockChartX1.GetValue("msft.close", 10))

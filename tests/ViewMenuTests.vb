@@ -78,7 +78,7 @@ Public Class ViewMenuTests
     <Fact>
     Public Sub SetYScaleFixesThePriceScaleUntilReset()
         Using Main = StartMain()
-            Dim Clock = Answer(Typing("40"), AddressOf Cancel, Typing("40"), Typing("20"), AddressOf Ok)
+            Dim Clock = Answer(Typing("40"), AddressOf Cancel, Typing("40"), Typing("20"))
             Dim Top = At(Main, 0, Main.StockChartX1.GetMaxValue("msft.high")).Y
             Main.mnuSetYScale.PerformClick()
             Assert.Equal(Top, At(Main, 0, Main.StockChartX1.GetMaxValue("msft.high")).Y)
@@ -86,9 +86,6 @@ Public Class ViewMenuTests
             Assert.Equal(Top, At(Main, 0, 40).Y)
             Main.mnuResetYScale.PerformClick()
             Assert.Equal(Top, At(Main, 0, Main.StockChartX1.GetMaxValue("msft.high")).Y)
-            Main.StockChartX1.RemoveSeries("msft.close")
-            Main.mnuResetYScale.PerformClick()
-            Assert.Single(Messages)
         End Using
     End Sub
 End Class
