@@ -47,6 +47,7 @@ L0:
         mnuAddSymbols_Click(eventSender, eventArgs)
     End Sub
     Public Sub mnuAddSymbols_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddSymbols.Click
+        On Error GoTo L0
         ' Each symbol is placed at a record index and at that record's low or high value. The
         ' tooltip stop is the low at record 50 minus 1; for example, a low of 27.40 gives a stop
         ' of $26.40.
@@ -55,16 +56,23 @@ L0:
         StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.low", 65), 65, STOCKCHARTXLib.SymbolType.Exit, "Exit 1", "EXIT!")
 
         StockChartX1.AddUserSymbolObject(STOCKCHARTXLib.SymbolType.Exit, "Test", "This is a user" + Chr(13) + Chr(10) + "defined symbol")
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Public Sub mnuAddFileBmp_Popup(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddFileBmp.Popup
         mnuAddFileBmp_Click(eventSender, eventArgs)
     End Sub
     Public Sub mnuAddFileBmp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuAddFileBmp.Click
+        On Error GoTo L0
         ' The bitmaps are loaded from the current working directory, which may differ from the
         ' executable's folder.
         StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 25), 25, Environment.CurrentDirectory & "\smiley.bmp", "Smile", "This smiley is " & Chr(13) + Chr(10) & Environment.CurrentDirectory & "\Smiley.bmp")
         StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 40), 40, Environment.CurrentDirectory & "\Pin.bmp", "Pin", "")
+        Exit Sub
+L0:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
     End Sub
 
     Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHelp.Click

@@ -177,15 +177,15 @@ Public Class ChartJobsTests
     <Fact>
     Public Sub ItemsThatNeedTheDeletedPriceSeriesReportAnError()
         Using Main = StartMain()
-            Dim Clock = Answer(Enumerable.Repeat(Of Action(Of Form))(AddressOf Ok, 8).ToArray())
+            Dim Clock = Answer(Enumerable.Repeat(Of Action(Of Form))(AddressOf Ok, 10).ToArray())
             For Each Name In {"msft.close", "msft.high", "msft.low"}
                 Main.StockChartX1.RemoveSeries(Name)
             Next
-            For Each Item In {Main.mnuResetYScale, Main.mnuGetMax, Main.mnuGetMin, Main.mnuSeriesColor, Main.mnuSeriesUpDownColors}
+            For Each Item In {Main.mnuResetYScale, Main.mnuGetMax, Main.mnuGetMin, Main.mnuSeriesColor, Main.mnuSeriesUpDownColors, Main.mnuAddSymbols, Main.mnuAddFileBmp}
                 Item.PerformClick()
             Next
             Main.cmdAddNew.PerformClick()
-            Assert.Equal(6, Messages.Count)
+            Assert.Equal(8, Messages.Count)
         End Using
     End Sub
 
