@@ -480,11 +480,7 @@ L0:
         ' noon.
         If (nHour = 0) Then nHour = 12
 
-        ' The Julian date goes through CStr and then CDbl. Both conversions use the current
-        ' culture.
-        szDate = CStr(StockChartX1.ToJulianDate(dtTime.Year, dtTime.Month, dtTime.Day, nHour, nMin, nSec))
-
-        Return CDbl(szDate)
+        Return StockChartX1.ToJulianDate(dtTime.Year, dtTime.Month, dtTime.Day, nHour, nMin, nSec)
 
 ' If parsing or conversion fails, control reaches here and the error is raised again to the caller.
 ' The compiler cannot see that, which is why BC42105 is disabled for this file.
