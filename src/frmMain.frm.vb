@@ -543,7 +543,6 @@ L0:
     End Function
 
     Function GetColor() As System.Drawing.Color
-        Dim SaveDlg As New System.Windows.Forms.SaveFileDialog()
         Dim ColorDlg As New System.Windows.Forms.ColorDialog()
         ColorDlg.ShowDialog()
         ColorDlg.Dispose()
