@@ -100,19 +100,19 @@ L0:
     End Sub
 
     Private Sub StockChartX1_DeleteSeries(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_DeleteSeriesEvent) Handles StockChartX1.DeleteSeries
-        LogEvent("DeleteSeries: " & CStr(eventArgs.name))
+        LogEvent("DeleteSeries: " & eventArgs.name)
     End Sub
 
     Private Sub StockChartX1_ItemDoubleClick(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemDoubleClickEvent) Handles StockChartX1.ItemDoubleClick
-        LogEvent("ItemDoubleClick: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+        LogEvent("ItemDoubleClick: " & eventArgs.name & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
     End Sub
 
     Private Sub StockChartX1_ItemLeftClick(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemLeftClickEvent) Handles StockChartX1.ItemLeftClick
-        LogEvent("ItemLeftClick: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+        LogEvent("ItemLeftClick: " & eventArgs.name & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
     End Sub
 
     Private Sub StockChartX1_ItemMouseMove(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemMouseMoveEvent) Handles StockChartX1.ItemMouseMove
-        LogEvent("ItemMouseMove: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+        LogEvent("ItemMouseMove: " & eventArgs.name & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
     End Sub
 
     Private Sub StockChartX1_ItemRightClick(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_ItemRightClickEvent) Handles StockChartX1.ItemRightClick
@@ -139,7 +139,7 @@ L0:
             ctmDeleteObject.Show(Me, Loc)
         End If
 
-        LogEvent("ItemRightClick: " & CStr(eventArgs.name) & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
+        LogEvent("ItemRightClick: " & eventArgs.name & ", X=, " & CStr(eventArgs.x) & "Y=" & CStr(eventArgs.y))
     End Sub
 
     Private Sub StockChartX1_Zoom(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles StockChartX1.Zoom
@@ -159,7 +159,7 @@ L0:
     End Sub
 
     Private Sub StockChartX1_SelectSeries(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_SelectSeriesEvent) Handles StockChartX1.SelectSeries
-        LogEvent("SelectSeries: " & CStr(eventArgs.name))
+        LogEvent("SelectSeries: " & eventArgs.name)
     End Sub
 
     Private Sub StockChartX1_MouseMoveEvent(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_MouseMoveEvent) Handles StockChartX1.MouseMoveEvent
