@@ -51,11 +51,11 @@ L0:
         ' Each symbol is placed at a record index and at that record's low or high value. The
         ' tooltip stop is the low at record 50 minus 1; for example, a low of 27.40 gives a stop
         ' of $26.40.
-        StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.low", 50), 50, STOCKCHARTXLib.SymbolType.LimitBuy, "Buy 1", "Buy MSFT here" + Chr(13) + Chr(10) + "and place stop at $" & CStr(CDec(StockChartX1.GetValue("msft.low", 50) - 1)))
+        StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.low", 50), 50, STOCKCHARTXLib.SymbolType.LimitBuy, "Buy 1", "Buy MSFT here" + vbCrLf + "and place stop at $" & CStr(CDec(StockChartX1.GetValue("msft.low", 50) - 1)))
         StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.high", 55), 55, STOCKCHARTXLib.SymbolType.LimitSell, "Sell 1", "Sell MSFT NOW BEFORE YOU GO BROKE!!!")
         StockChartX1.AddSymbolObject(0, StockChartX1.GetValue("msft.low", 65), 65, STOCKCHARTXLib.SymbolType.Exit, "Exit 1", "EXIT!")
 
-        StockChartX1.AddUserSymbolObject(STOCKCHARTXLib.SymbolType.Exit, "Test", "This is a user" + Chr(13) + Chr(10) + "defined symbol")
+        StockChartX1.AddUserSymbolObject(STOCKCHARTXLib.SymbolType.Exit, "Test", "This is a user" + vbCrLf + "defined symbol")
         Exit Sub
 L0:
         MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Error: " & CStr(Err.Number))
@@ -68,7 +68,7 @@ L0:
         On Error GoTo L0
         ' The bitmaps are loaded from the current working directory, which may differ from the
         ' executable's folder.
-        StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 25), 25, Environment.CurrentDirectory & "\smiley.bmp", "Smile", "This smiley is " & Chr(13) + Chr(10) & Environment.CurrentDirectory & "\Smiley.bmp")
+        StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 25), 25, Environment.CurrentDirectory & "\smiley.bmp", "Smile", "This smiley is " & vbCrLf & Environment.CurrentDirectory & "\Smiley.bmp")
         StockChartX1.AddSymbolObjectFromFile(0, StockChartX1.GetValue("msft.low", 40), 40, Environment.CurrentDirectory & "\Pin.bmp", "Pin", "")
         Exit Sub
 L0:
@@ -207,7 +207,7 @@ L0:
 
     Private Sub StockChartX1_EnumSeriesEvent(sender As Object, e As AxSTOCKCHARTXLib._DStockChartXEvents_EnumSeriesEvent) Handles StockChartX1.EnumSeriesEvent
         ' The series type is shown as its numeric enum value.
-        MsgBox("Name: " & e.name & Chr(13) & Chr(10) & "Panel: " & CStr(e.panel) & Chr(13) & Chr(10) & "Series Type: " & CStr(CInt(e.typeOfSeries)), vbOKOnly)
+        MsgBox("Name: " & e.name & vbCrLf & "Panel: " & CStr(e.panel) & vbCrLf & "Series Type: " & CStr(CInt(e.typeOfSeries)), vbOKOnly)
     End Sub
 
     Private Sub mnuTrendLine_Click_1(sender As Object, e As EventArgs) Handles mnuTrendLine.Click
