@@ -185,11 +185,8 @@ L0:
             Exit Sub
         End If
 
-        Dim Val As Double
         ' The label shows the close of the last visible record, not the last loaded one.
-        Val = (StockChartX1.GetValue("msft.close", StockChartX1.LastVisibleRecord))
-
-        StockChartX1.ShowLastTick("msft.close", Val)
+        StockChartX1.ShowLastTick("msft.close", StockChartX1.GetValue("msft.close", StockChartX1.LastVisibleRecord))
 
     End Sub
 
