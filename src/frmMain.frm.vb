@@ -171,12 +171,12 @@ L0:
     End Sub
 
     Private Sub StockChartX1_PaintEvent(ByVal eventSender As Object, ByVal eventArgs As AxSTOCKCHARTXLib._DStockChartXEvents_PaintEvent) Handles StockChartX1.PaintEvent
-        Dim Panel1 As Integer
-        Panel1 = StockChartX1.GetPanelBySeriesName("msft.close")
+        Dim MainPanel As Integer
+        MainPanel = StockChartX1.GetPanelBySeriesName("msft.close")
 
         ' The control raises PaintEvent once per panel. The last-tick label is drawn only while
         ' the panel holding msft.close is being painted.
-        If (Panel1 <> eventArgs.panel) Then
+        If (MainPanel <> eventArgs.panel) Then
             Exit Sub
         End If
 
@@ -379,23 +379,23 @@ L0:
 
         Dim ind As Long
         ind = 62
-        Dim Str1 As String
-        Str1 = "Custom indicator"
+        Dim IndicatorName As String
+        IndicatorName = "Custom indicator"
         Dim SeriesNumber As Long
         ' One more than the number of indicators of this type already present. This number makes
         ' each name distinct. For example, one existing indicator gives "Custom indicator 2", and
         ' the first one keeps the bare name.
         SeriesNumber = StockChartX1.GetIndicatorCountByType(ind) + 1
-        If SeriesNumber > 1 Then Str1 = Str1 & " " & SeriesNumber
+        If SeriesNumber > 1 Then IndicatorName = IndicatorName & " " & SeriesNumber
 
         ' Add "serverless" custom indicator to panel4
-        StockChartX1.AddIndicatorSeries(ind, Str1, Panel4, True)
+        StockChartX1.AddIndicatorSeries(ind, IndicatorName, Panel4, True)
 
         ' Add custom indicator custom properties
-        StockChartX1.AddCustomIndDlgIndPropInt(Str1, STOCKCHARTXLib.ParamType.DlgInt, 10)
-        StockChartX1.AddCustomIndDlgIndPropInt(Str1, STOCKCHARTXLib.ParamType.DlgSelect, 12)
-        StockChartX1.AddCustomIndDlgIndPropStr(Str1, STOCKCHARTXLib.ParamType.DlgText, "")
-        StockChartX1.AddCustomIndDlgIndPropDbl(Str1, STOCKCHARTXLib.ParamType.DlgUpdown, 16.0#)
+        StockChartX1.AddCustomIndDlgIndPropInt(IndicatorName, STOCKCHARTXLib.ParamType.DlgInt, 10)
+        StockChartX1.AddCustomIndDlgIndPropInt(IndicatorName, STOCKCHARTXLib.ParamType.DlgSelect, 12)
+        StockChartX1.AddCustomIndDlgIndPropStr(IndicatorName, STOCKCHARTXLib.ParamType.DlgText, "")
+        StockChartX1.AddCustomIndDlgIndPropDbl(IndicatorName, STOCKCHARTXLib.ParamType.DlgUpdown, 16.0#)
 
         ' Init custom indicator data. This data never recalculates in our case
         ' because array size is not changed. The SetCustomIndicatorData() will also force pannel update.
@@ -416,7 +416,7 @@ L0:
         ind_data(13) = 45.12#
 
         ' Set custom data
-        StockChartX1.SetCustomIndicatorData(Str1, ind_data, False)
+        StockChartX1.SetCustomIndicatorData(IndicatorName, ind_data, False)
 
         StockChartX1.CtlUpdate()
         Exit Sub
