@@ -3,8 +3,8 @@ Imports System.Reflection
 ' Windows Forms under Mono wants one window thread at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Runs the main window as its Sub Main does, and answers the modal dialogs that a job opens the way
-' a user would: a timer finds each one in Application.OpenForms, fills it and closes it.
+' Runs the main window as its Sub Main does, and answers the modal dialogs that a menu item opens
+' the way a user would: a timer finds each one in Application.OpenForms, fills it and closes it.
 Friend Module Ui
     Friend ReadOnly Messages As New List(Of String)
 

@@ -1,7 +1,7 @@
 Imports System.IO
 
-' The first commit's own chart jobs, from the program's start.
-Public Class ChartJobsTests
+' Loading, saving and reloading the chart, its drawings, indicators and series, and its mouse events.
+Public Class ChartTests
     Private Shared Function Events(Main As frmMain) As String
         Return String.Join("|", Main.lstEvents.Items.Cast(Of String)())
     End Function
