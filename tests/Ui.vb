@@ -10,6 +10,8 @@ Friend Module Ui
 
     Friend Function StartMain() As frmMain
         Messages.Clear()
+        ' The real pointer stays off the window, so the window system sends the chart no mouse move of its own.
+        Cursor.Position = New Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
         Dim Main As New frmMain()
         Main.Show()
         Application.DoEvents()
