@@ -43,7 +43,7 @@ Public Class ViewMenuTests
     Public Sub RealtimeModeShowsTheLastTick()
         Using Main = StartMain()
             Dim Chart = Main.StockChartX1
-            Dim Tick = New Point(Chart.Width - 20, At(Main, 70, Chart.GetValue("msft.close", 70)).Y)
+            Dim Tick = New Point(Chart.Width - 3, At(Main, 70, Chart.GetValue("msft.close", 70)).Y)
             For Each Shown In {True, False}
                 Main.mnuRealtime.PerformClick()
                 Assert.Equal(Shown, Main.mnuRealtime.Checked)
